@@ -25,7 +25,7 @@ Namespace System.Data.OleDb
     End Class
 
     Public Class OleDbParameterCollection
-        Friend ReadOnly Command As SqliteCommand
+        Private ReadOnly Command As SqliteCommand
 
         Friend Sub New(command As SqliteCommand)
             Me.Command = command

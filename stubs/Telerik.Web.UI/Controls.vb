@@ -3,29 +3,24 @@
 
 Public Enum EditorNewLineModes
     Br
-    P
 End Enum
 
 Public Enum EditorToolbarMode
-    [Default]
     PageTop
 End Enum
 
 Public Enum EditorStripFormattingOptions
-    None
     AllExceptNewLines
 End Enum
 
 <Flags>
 Public Enum EditModes
     Design = 1
-    Html = 2
-    Preview = 4
+    Preview = 2
 End Enum
 
 <Flags>
 Public Enum EditorFilters
-    None = 0
     DefaultFilters = 1
     PdfExportFilter = 2
     PrintFilter = 4
