@@ -15,7 +15,8 @@ Partial Class admin_backups_outagenotification
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
-        ' These checks run only on the first request. Postbacks rely on the button state set here.
+        ' These checks run only on the first request. SendButton_Click checks the session and the role
+        ' again; the other checks rely on the button state set here.
         If Not Page.IsPostBack = True Then
 
             Common.QuerySessionStatus(Page.Request.Url.AbsolutePath)
@@ -56,6 +57,11 @@ Partial Class admin_backups_outagenotification
 
     Protected Sub SendButton_Click(sender As Object, e As EventArgs) Handles SendButton.Click
 
+        Common.QuerySessionStatus(Page.Request.Url.AbsolutePath)
+        If Not SecurityAdmin.QueryIfSecurityAdminRole("PS Backups and Upgrades") Then
+            Response.Redirect("/error/nonsecurityadmin.aspx", true)
+        End If
+
         Dim EmailSignature As String = ""
 
         Dim SQL As String
@@ -66,23 +72,23 @@ Partial Class admin_backups_outagenotification
         Try
         
             ' Begin by getting a valid list of email addresses for all enabled and active user accounts with valid emaill addresses
-            Dim objPWMasterConnection As New OleDbConnection("Provider=SQLNCLI11;" & ConfigurationManager.ConnectionStrings("PasswordstateConnectionString").ConnectionString)
+            Using objPWMasterConnection As New OleDbConnection("Provider=SQLNCLI11;" & ConfigurationManager.ConnectionStrings("PasswordstateConnectionString").ConnectionString)
             ' The OLE DB provider is prefixed because the configured connection string is shared
             ' with other code.
             objPWMasterConnection.Open()
 
             SQL = "SELECT EmailAddress FROM [UserAccounts] WHERE (Enabled = 1) AND (EmailAddress <> '')"
-            Dim myCommand As New OleDbCommand(SQL, objPWMasterConnection)
-            Dim recReader As OleDbDataReader = myCommand.ExecuteReader()
+            Using myCommand As New OleDbCommand(SQL, objPWMasterConnection)
+            Using recReader As OleDbDataReader = myCommand.ExecuteReader()
             If recReader.HasRows Then
                 Do While recReader.Read()
                     ToEmailAddresses = ToEmailAddresses & recReader("EmailAddress").ToString() & ";"
                 Loop
             End If
 
-            recReader.Dispose()
-            myCommand.Dispose()
-            objPWMasterConnection.Dispose()
+            End Using
+            End Using
+            End Using
 
 
             Dim Body As String = RadEditor1.Content
@@ -96,12 +102,12 @@ Partial Class admin_backups_outagenotification
                 ' The sender is the only To recipient. Everyone else is a blind copy, so
                 ' recipients never see each other's addresses. The subject comes from the session
                 ' value set when the template was loaded.
-                SendEmail(Session("EmailSubject"),FromEmailAddress, Session("EmailAddress"), Body, ToEmailAddresses)
+                If Not SendEmail(Session("EmailSubject"),FromEmailAddress, Session("EmailAddress"), Body, ToEmailAddresses) Then Exit Sub
                 ToEmailAddresses = ""
             End If
 
             ' EmailSent() runs even when no enabled user has an address and nothing was sent. It
-            ' does not run after an exception, so the window stays open.
+            ' does not run after an exception or a failed send, so the window stays open.
             Dim scriptString As String = "EmailSent();"
             ScriptManager.RegisterStartupScript(Me, Me.GetType(), "CloseWindow", scriptString.ToString(), True)
        
@@ -114,13 +120,13 @@ Partial Class admin_backups_outagenotification
 
     End Sub
     
-    Public Shared Sub SendEmail(strSubject As String,strFromAddress As String, strToAddress As String, strBody As String, BCCAddresses As String)
+    Public Shared Function SendEmail(strSubject As String,strFromAddress As String, strToAddress As String, strBody As String, BCCAddresses As String) As Boolean
 
         Dim strRedirectPath As String = ""
        
         Try
         
-        Dim smtp As New System.Net.Mail.SmtpClient()
+        Using smtp As New System.Net.Mail.SmtpClient()
         ' The timeout is in milliseconds: 300000 ms is 5 minutes, to allow one send with many
         ' blind copies.
         smtp.Timeout = 300000
@@ -145,7 +151,7 @@ Partial Class admin_backups_outagenotification
 
         smtp.DeliveryMethod = System.Net.Mail.SmtpDeliveryMethod.Network
 
-        Dim mailMsg As New System.Net.Mail.MailMessage()
+        Using mailMsg As New System.Net.Mail.MailMessage()
         mailMsg.To.Clear()
         mailMsg.IsBodyHtml = True
         mailMsg.To.Add(New System.Net.Mail.MailAddress(strToAddress))
@@ -161,8 +167,9 @@ Partial Class admin_backups_outagenotification
         mailMsg.Body = strBody
         smtp.Send(mailMsg)
 
-        mailMsg.Dispose()
-        smtp.Dispose()
+        End Using
+        End Using
+        Return True
 
         Catch ex As Exception
         
@@ -176,7 +183,9 @@ Partial Class admin_backups_outagenotification
 
         End Try
 
-    End Sub
+        Return False
+
+    End Function
 
     Function ReturnEmailTemplateContent() As String
 

@@ -27,8 +27,8 @@ Public Class OutageNotificationTests
         Return Client.GetAsync(PageUrl).Result
     End Function
 
-    ' Opens the page, then posts it back with Send as the event target and the editor holding the given HTML.
-    Private Function Send(editorHtml As String, Optional change As String = "") As String
+    ' Opens the page, applies the second change, then posts it back with Send as the event target and the editor holding the given HTML.
+    Private Function Send(editorHtml As String, Optional change As String = "", Optional changeAfterOpening As String = "") As String
         For Each message In Directory.GetFiles(MailDir)
             File.Delete(message)
         Next
@@ -37,6 +37,7 @@ Public Class OutageNotificationTests
         For Each field As Match In Regex.Matches(page, "<input type=""hidden"" name=""([^""]+)"" id=""[^""]*"" value=""([^""]*)""")
             fields(field.Groups(1).Value) = WebUtility.HtmlDecode(field.Groups(2).Value)
         Next
+        If changeAfterOpening <> "" Then Execute(changeAfterOpening)
         fields("__EVENTTARGET") = "SendButton"
         fields("RadEditor1") = Uri.EscapeDataString(editorHtml)
         Return Client.PostAsync(PageUrl, New FormUrlEncodedContent(fields)).Result.Content.ReadAsStringAsync().Result
@@ -93,9 +94,15 @@ Public Class OutageNotificationTests
 
     <Fact>
     Public Sub FailedSendSendsNothingAndIsLogged()
-        Send("<p>Outage</p>", "UPDATE UserAccounts SET EmailAddress = 'not an address' WHERE UserID = 2;")
+        Assert.DoesNotContain("EmailSent();", Send("<p>Outage</p>", "UPDATE UserAccounts SET EmailAddress = 'not an address' WHERE UserID = 2;"))
         Assert.Empty(Directory.GetFiles(MailDir))
         Assert.Equal(1L, Execute("SELECT COUNT(*) FROM DebugInfo WHERE Type = 'Error' AND UserID = 1"))
+    End Sub
+
+    <Fact>
+    Public Sub SendWithoutTheRoleSendsNothing()
+        Send("<p>Outage</p>", changeAfterOpening:="DELETE FROM SecurityAdminRoles;")
+        Assert.Empty(Directory.GetFiles(MailDir))
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
