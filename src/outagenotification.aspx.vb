@@ -62,8 +62,6 @@ Partial Class admin_backups_outagenotification
             Response.Redirect("/error/nonsecurityadmin.aspx", true)
         End If
 
-        Dim EmailSignature As String = ""
-
         Dim SQL As String
         Dim ToEmailAddresses As String = ""
 
@@ -93,7 +91,6 @@ Partial Class admin_backups_outagenotification
 
             Dim Body As String = RadEditor1.Content
             Dim FromEmailAddress As String
-            Dim errorString As string = ""
 
             FromEmailAddress = Session("FirstName") & " " & Session("Surname") & " <" & Session("EmailAddress") & ">"
 
@@ -109,7 +106,7 @@ Partial Class admin_backups_outagenotification
             ' EmailSent() runs even when no enabled user has an address and nothing was sent. It
             ' does not run after an exception or a failed send, so the window stays open.
             Dim scriptString As String = "EmailSent();"
-            ScriptManager.RegisterStartupScript(Me, Me.GetType(), "CloseWindow", scriptString.ToString(), True)
+            ScriptManager.RegisterStartupScript(Me, Me.GetType(), "CloseWindow", scriptString, True)
        
         Catch ex As Exception
             ' The error is kept in the session and logged, and nothing is shown to the user.
@@ -190,10 +187,8 @@ Partial Class admin_backups_outagenotification
     Function ReturnEmailTemplateContent() As String
 
         Dim EmailBody As String = ""
-        Dim EmailSubject As String = ""
 
-        Dim dt as DataTable = new DataTable
-        dt = Passwordstate.EmailTemplate.QueryEmailTemplateByCategory("Passwordstate Outage Notification")
+        Dim dt as DataTable = Passwordstate.EmailTemplate.QueryEmailTemplateByCategory("Passwordstate Outage Notification")
 
         If dt.Rows.Count = 0 Then        
             Session("FunctionCall") = "Page = " & Page.Request.Url.AbsolutePath & ", Method = " & System.Reflection.MethodBase.GetCurrentMethod().Name.ToString()
